@@ -11,9 +11,7 @@ Public Class Local_Save
             Dim db As Database = doc.Database
             Dim savePath As String = CStr(Core.Application.GetSystemVariable("SAVEFILEPATH"))
             Dim dwgName As String = CStr(Core.Application.GetSystemVariable("DWGNAME"))
-            ' Replace compares case-sensitively by default, so only a lowercase ".dwg" becomes
-            ' ".sv$", and every occurrence in the name is changed.
-            dwgName = Replace(dwgName, ".dwg", ".sv$")
+            dwgName = IO.Path.ChangeExtension(dwgName, ".sv$")
             Dim FilePath As String = savePath & dwgName
             db.SaveAs(FilePath, DwgVersion.Newest)
             doc.Editor.WriteMessage("Local Save completed: " & FilePath)
